@@ -1,0 +1,1 @@
+<html><body><p>You do not have permission to see this page.</p></body></html>

@@ -73,4 +73,22 @@ Public Class AccessReasonTests
         Assert.Equal(2, b.Mails().Count)
     End Sub
 
+    <Fact>
+    Public Sub VisibilityToggleRevealsWithAuditAndMasksAgain()
+        Dim b As New Browser()
+        b.Open()
+        b.PostBack("ShowPasswordButton", "Reason", "Checking")
+
+        Dim html As String = b.PostBack("", "Reason", "Looking", "VisibilityButton.x", "4", "VisibilityButton.y", "4")
+        Assert.Matches("<input type=""text"" value=""S3cret!x"" name=""Password""", html)
+        Assert.Contains("images/zoomout.png", html)
+        Assert.Equal($"Password Viewed|{Notes(b, "Title = sw01, UserName = admin, Description = Core switch", "Looking.")}|{b.ID}|{b.ID}", b.Audits()(1))
+        Assert.Equal(2, b.Mails().Count)
+
+        html = b.PostBack("", "Reason", "Looking", "VisibilityButton.x", "4", "VisibilityButton.y", "4")
+        Assert.Matches("<input type=""password"" name=""Password""", html)
+        Assert.Contains("images/zoomin.png", html)
+        Assert.Equal(2, b.Audits().Count)
+    End Sub
+
 End Class

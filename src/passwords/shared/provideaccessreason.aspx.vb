@@ -15,6 +15,8 @@ Partial Class passwords_shared_provideaccessreason
             litHead.Text = Environment.NewLine & Common.ReturnCSSStyling()
 
             Session("PasswordList") = PasswordList.ReturnPasswordListName(Request.QueryString("PasswordListID"))
+            Session("PasswordListID") = Request.QueryString("PasswordListID")
+            Session("PasswordID") = Request.QueryString("PasswordID")
 
             If Request.QueryString("ViewPassword") = "true" Then
                 QueryIfUserHasPermissions()

@@ -38,7 +38,7 @@ Partial Class passwords_shared_provideaccessreason
 
         If dt.Rows.Count = 0 Then
             HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodInfo.GetCurrentMethod.Name.ToString
-            Response.Redirect("/error/recordnotfound.aspx", False)
+            Response.Redirect("/error/recordnotfound.aspx")
         Else
             For Each dr As DataRow In dt.Rows
                 Hidden_Title.Text = dr("Title").ToString()

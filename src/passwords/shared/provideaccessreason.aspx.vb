@@ -37,7 +37,7 @@ Partial Class passwords_shared_provideaccessreason
         dt = Passwordstate.Password.QueryPassword(strArray)
 
         If dt.Rows.Count = 0 Then
-            HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodInfo.GetCurrentMethod.Name.ToString
+            HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodInfo.GetCurrentMethod.Name
             Response.Redirect("/error/recordnotfound.aspx")
         Else
             For Each dr As DataRow In dt.Rows

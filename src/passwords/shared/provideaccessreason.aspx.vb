@@ -153,9 +153,7 @@ Partial Class passwords_shared_provideaccessreason
         Email.NotifySubscribers("Password Copied To Clipboard", Request.QueryString("PasswordListID"), Session("PasswordList"), Request.QueryString("PasswordID"), Hidden_Title.Text, "")
         Audit.AddAuditing(str_AuditLogNotes, str_AuditLogNotesData, Request.QueryString("PasswordListID"), Request.QueryString("PasswordID"))
 
-        Dim sb As String
-        sb = "top.initiateClipboardClear();"
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ClearClipboard", sb.ToString, True)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "ClearClipboard", "top.initiateClipboardClear();", True)
 
     End Sub
 

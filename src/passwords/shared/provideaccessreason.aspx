@@ -31,7 +31,6 @@
         <asp:TextBox ID="Hidden_Title" runat="server" style="display: none" />
         <asp:TextBox ID="Hidden_UserName" runat="server" style="display: none" />
         <asp:TextBox ID="Hidden_Description" runat="server" style="display: none" />
-        <input type="hidden" id="hiddenPasswordField" runat="server" />
         <asp:LinkButton ID="AddAuditLink" runat="server" CausesValidation="false" style="display: none" />
     </form>
 </body>

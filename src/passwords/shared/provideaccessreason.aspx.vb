@@ -131,8 +131,6 @@ Partial Class passwords_shared_provideaccessreason
         Dim UserName As String = Hidden_UserName.Text
 
 
-        Dim str_password() As String = hiddenPasswordField.Value.ToString.Split(New Char() {ChrW(191)})
-
         ' For Auditing purposes.
         str_AuditLogNotes = "Password Copied to Clipboard"
         str_AuditLogNotesData = HttpContext.Current.Session("FirstName") & " " & HttpContext.Current.Session("Surname") & " (" & HttpContext.Current.Session("UserID") & ") copied the password for '" & Hidden_Title.Text & "' (" & Session("PasswordList") & ") to the clipboard. "
@@ -196,7 +194,7 @@ Partial Class passwords_shared_provideaccessreason
         ShowPasswordButton.OnClientClick = Nothing
         ShowPasswordButton.CssClass = "stLink2_Disabled"
 
-        Dim i_UseOneTimePasswordsFeature As Boolean = Passwordstate.Password.CheckIfOneTimeAccess(Request.QueryString("PasswordID"), Hidden_Title.Text, Request.QueryString("PasswordListID"), Session("PasswordList"))
+        Passwordstate.Password.CheckIfOneTimeAccess(Request.QueryString("PasswordID"), Hidden_Title.Text, Request.QueryString("PasswordListID"), Session("PasswordList"))
 
     End Sub
 
